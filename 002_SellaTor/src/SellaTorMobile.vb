@@ -6,7 +6,7 @@ Public Class SellaTorMobile
     Private bolSettingsLoaded As Boolean = False
     'Make sure settings are being written to the proper location.
     Private strSettingsPath As String = System.IO.Path.GetDirectoryName _
-        (System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase) _
+        (System.Reflection.Assembly.GetExecutingAssembly().Location) _
         & System.IO.Path.DirectorySeparatorChar
     Private myRTP As RTPData
 

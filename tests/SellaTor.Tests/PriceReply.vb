@@ -1,6 +1,9 @@
 Imports System.Net
 Imports System.Net.Sockets
 
+' GetRTP's proxy and the forms are shared by all tests, so the tests run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Answers every request with one reply line, and points WebRequest.DefaultWebProxy at itself
 ''' so that GetRTP's request to the price server reaches it.
@@ -9,10 +12,10 @@ Friend Class PriceReply
     Implements IDisposable
 
     Private myListener As New HttpListener
-    Private strReply As String
+    Public Property Reply As String
 
     Public Sub New(ByVal reply As String)
-        strReply = reply
+        Me.Reply = reply
         Dim intPort As Integer = FreePort()
         myListener.Prefixes.Add("http://*:" & intPort & "/")
         myListener.Start()
@@ -51,7 +54,7 @@ Friend Class PriceReply
             Return
         End Try
         myListener.BeginGetContext(AddressOf Answer, Nothing)
-        Dim myBuffer() As Byte = Text.Encoding.UTF8.GetBytes(strReply & vbLf)
+        Dim myBuffer() As Byte = Text.Encoding.UTF8.GetBytes(Reply & vbLf)
         myContext.Response.OutputStream.Write(myBuffer, 0, myBuffer.Length)
         myContext.Response.Close()
     End Sub
