@@ -15,7 +15,6 @@ Module RtpServer
         Do
             Dim myContext As HttpListenerContext = myListener.GetContext()
             Dim myBuffer() As Byte = Text.Encoding.UTF8.GetBytes(ReplyLine(args(1)) & vbLf)
-            myContext.Response.ContentType = "text/javascript"
             myContext.Response.OutputStream.Write(myBuffer, 0, myBuffer.Length)
             myContext.Response.Close()
         Loop
