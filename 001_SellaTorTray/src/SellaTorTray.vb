@@ -73,6 +73,7 @@ Public Module SellaTorTray
         ' The price is scaled to a colour channel and stored in an Integer. For example, 2.5 gives
         ' 80, so the fill is RGB(80, 255, 0). Color.FromArgb accepts only 0 to 255 per channel.
         theBackBrushColor = CDbl(strPrice) * 32
+        If theBackBrushColor < 0 Then theBackBrushColor = 0
 
 
         If CDbl(strPrice) > 8 Then
@@ -112,8 +113,9 @@ Public Module SellaTorTray
         End If
 
         ' Same colour mapping as the top half, but it fills the bottom half with the predicted
-        ' price.
-        theBackBrushColor = sglPredictedPrice * 32
+        ' price, rounded down so that a price just under 8 gives 255, not 256.
+        theBackBrushColor = Int(sglPredictedPrice * 32)
+        If theBackBrushColor < 0 Then theBackBrushColor = 0
 
 
         If sglPredictedPrice > 8 Then

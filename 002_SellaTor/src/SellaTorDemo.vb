@@ -71,7 +71,8 @@ Public Module SellaTorDemo
             gAlt.FillRectangle(New SolidBrush(Color.FromArgb(255, 255, 255, 0)), New Rectangle(0, 0, 16, 8))
         End If
 
-        intBackgroundColor = sglPredictedPrice * 32
+        ' Rounded down so that a predicted price just under 8 gives 255, not 256.
+        intBackgroundColor = Int(sglPredictedPrice * 32)
         If intBackgroundColor < 0 Then intBackgroundColor = 0
         If sglPredictedPrice > 8 Then
             If intBackgroundColor > 255 Then

@@ -59,8 +59,9 @@ Public Class SellaTorMobile
         Dim Hex As Integer
         ' Scales price to a 0-255 colour channel, e.g. 4 gives 128, so the text is (128,255,0). At
         ' 8 the product reaches 256, past the channel range, which is why exactly 8 gets plain
-        ' yellow below.
-        Hex = myRTP.Price * 32
+        ' yellow below. Rounding down keeps a price just under 8 at 255; a negative price gives 0.
+        Hex = Int(myRTP.Price * 32)
+        If Hex < 0 Then Hex = 0
         If myRTP.Price > 8 Then
             If Hex > 255 Then
                 lblPrice.ForeColor = Color.FromArgb(255, 0, 0)
@@ -72,7 +73,8 @@ Public Class SellaTorMobile
         Else
             lblPrice.ForeColor = Color.FromArgb(255, 255, 0)
         End If
-        Hex = myRTP.PredictedPrice * 32
+        Hex = Int(myRTP.PredictedPrice * 32)
+        If Hex < 0 Then Hex = 0
         If myRTP.PredictedPrice > 8 Then
             If Hex > 255 Then
                 lblPrediction.ForeColor = Color.FromArgb(255, 0, 0)

@@ -26,6 +26,16 @@ Public Class SellaTorMobileTests
             Assert.Equal(New DateTime(2026, 12, 15, 15, 0, 0) & " is:", myForm.lblFuture.Text)
             Assert.Equal("9.25", myForm.lblPrediction.Text)
             Assert.Equal(Color.FromArgb(255, 0, 0), myForm.lblPrediction.ForeColor)
+
+            ' Prices below zero and just under 8 stay within the colour range.
+            myReply.Reply = PriceReply.Line("-1", "7.99")
+            Tick(myForm, "tmrRefersh_Tick")
+            Assert.Equal(Color.FromArgb(0, 255, 0), myForm.lblPrice.ForeColor)
+            Assert.Equal(Color.FromArgb(255, 255, 0), myForm.lblPrediction.ForeColor)
+            myReply.Reply = PriceReply.Line("7.99", "-1")
+            Tick(myForm, "tmrRefersh_Tick")
+            Assert.Equal(Color.FromArgb(255, 255, 0), myForm.lblPrice.ForeColor)
+            Assert.Equal(Color.FromArgb(0, 255, 0), myForm.lblPrediction.ForeColor)
         End Using
     End Sub
 

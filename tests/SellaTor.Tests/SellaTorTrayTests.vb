@@ -67,6 +67,14 @@ Public Class SellaTorTrayTests
     End Sub
 
     <Fact>
+    Public Sub ColoursNegativePricesAndPricesJustUnderEightWithinTheRange()
+        Dim myIcon As Bitmap = IconFor("-1.5", "7.99")
+        Assert.Equal(Color.FromArgb(0, 255, 0), myIcon.GetPixel(0, 0))
+        Assert.Equal(Color.FromArgb(255, 255, 0), myIcon.GetPixel(0, 15))
+        Assert.Equal(Color.FromArgb(0, 255, 0), IconFor("1", "-2").GetPixel(0, 15))
+    End Sub
+
+    <Fact>
     Public Sub TrimsThePriceTextToFitTheIcon()
         AssertSameImage(IconFor("12"), IconFor("12.34"))
         ' "5" shows "5.0", as "5.04" does.
