@@ -61,6 +61,7 @@ Public Module SellaTorTray
         Dim theBrush As Brush = New SolidBrush(System.Drawing.Color.Black())
         Dim g As Graphics = Graphics.FromImage(bmpIcon)
         Dim gAlt As Graphics = Graphics.FromImage(bmpAltIcon)
+        gAlt.Clear(Color.Transparent)
         Dim theLayoutRectangle As New Rectangle(0, 0, 16, 16)
         Dim theBackBrush As Brush
         Dim theBackBrushColor As Integer
@@ -81,8 +82,8 @@ Public Module SellaTorTray
                 theBackBrush = New SolidBrush(Color.FromArgb(255, 255, 0, 0))
                 g.FillRectangle(theBackBrush, New Rectangle(0, 0, 16, 8))
                 theBackBrush.Dispose()
-                ' Extreme price: the main bitmap gets solid red, the alternate gets a zero-alpha
-                ' brush, and the flash timer starts.
+                ' Extreme price: the main bitmap gets solid red, the alternate half stays clear (a
+                ' zero-alpha brush paints nothing), and the flash timer starts.
                 theBackBrush = New SolidBrush(Color.FromArgb(000, 255, 0, 0))
                 gAlt.FillRectangle(theBackBrush, New Rectangle(0, 0, 16, 8))
                 theBackBrush.Dispose()

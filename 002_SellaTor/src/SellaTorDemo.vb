@@ -37,6 +37,7 @@ Public Module SellaTorDemo
         Dim drawRect As Rectangle
         Dim g As Graphics = Graphics.FromImage(bmpIcon)
         Dim gAlt As Graphics = Graphics.FromImage(bmpAltIcon)
+        gAlt.Clear(Color.Transparent)
 
         ' The top half, rows 0 to 7, shows the current price and the bottom half shows the
         ' predicted price.

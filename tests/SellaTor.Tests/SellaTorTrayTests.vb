@@ -62,6 +62,10 @@ Public Class SellaTorTrayTests
             .Invoke(Nothing, New Object() {Nothing, EventArgs.Empty})
         IconFor("1", "9.25")
         Assert.True(Tray.tmrExtremePrice.Enabled)
+        ' The flashing half of the alternate icon is clear, not left as an earlier update drew it.
+        Dim myAltIcon As Bitmap = GetType(Tray).GetField("bmpAltIcon", _
+            BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Assert.Equal(0, CInt(myAltIcon.GetPixel(0, 15).A))
         IconFor("7.5", "7.5")
         Assert.False(Tray.tmrExtremePrice.Enabled)
     End Sub
