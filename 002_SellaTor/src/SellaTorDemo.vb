@@ -6,6 +6,10 @@ Public Module SellaTorDemo
     Dim bmpIcon As New Bitmap(16, 16)
     Dim bmpAltIcon As New Bitmap(16, 16)
 
+    <Runtime.InteropServices.DllImport("user32", SetLastError:=True)> _
+    Private Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
     <STAThread()>
     Public Sub Main(ByVal args As String())
         notifyPrice.ContextMenuStrip = contextNotify
@@ -95,7 +99,15 @@ Public Module SellaTorDemo
 
         g.DrawString(strPrice, drawFont, drawBrush, drawRect, drawFormat)
         gAlt.DrawString(strPrice, drawFont, drawBrush, drawRect, drawFormat)
-        notifyPrice.Icon = System.Drawing.Icon.FromHandle(bmpIcon.GetHicon)
+        ' Icon.FromHandle does not own the handle that GetHicon makes, so it is destroyed here.
+        Dim hIcon As IntPtr = bmpIcon.GetHicon
+        notifyPrice.Icon = System.Drawing.Icon.FromHandle(hIcon)
+        DestroyIcon(hIcon)
+        drawFont.Dispose()
+        drawBrush.Dispose()
+        drawFormat.Dispose()
+        g.Dispose()
+        gAlt.Dispose()
     End Sub
 
     Private Sub tmrUpdate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrUpdate.Tick
@@ -130,10 +142,14 @@ Public Module SellaTorDemo
     End Sub
 
     Private Sub tmrExtremePrice_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrExtremePrice.Tick
-        notifyPrice.Icon = System.Drawing.Icon.FromHandle(bmpAltIcon.GetHicon)
+        Dim hIcon As IntPtr = bmpAltIcon.GetHicon
+        notifyPrice.Icon = System.Drawing.Icon.FromHandle(hIcon)
+        DestroyIcon(hIcon)
         ' The alternate image shows for 300 ms of each one-second tick, and the UI thread is
         ' blocked meanwhile.
         System.Threading.Thread.Sleep(300)
-        notifyPrice.Icon = System.Drawing.Icon.FromHandle(bmpIcon.GetHicon)
+        hIcon = bmpIcon.GetHicon
+        notifyPrice.Icon = System.Drawing.Icon.FromHandle(hIcon)
+        DestroyIcon(hIcon)
     End Sub
 End Module
