@@ -26,7 +26,7 @@ Public Class SellaTorMobile
     End Enum
 
     <DllImport("CoreDLL.dll", EntryPoint:="ShowWindow", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Public Shared Function ShowWindow(ByVal hWnd As IntPtr, ByVal nCmdShow As Long) As Boolean
+    Public Shared Function ShowWindow(ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
 
     End Function
 
