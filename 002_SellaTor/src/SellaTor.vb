@@ -119,8 +119,12 @@ Public Module SellaTor
             ' point, and the fields set before it keep their values.
             myRTPData.TimeStamp = CurrentDate & " " & CurrentTime
             myRTPData.Price = CurrentPrice
-            ' The predicted time is paired with the current date.
+            ' The predicted time is paired with the current date, or the next day when it falls
+            ' before the current time (the prediction is past midnight).
             myRTPData.PredictedTimeStamp = CurrentDate & " " & PredictedTime
+            If myRTPData.PredictedTimeStamp < myRTPData.TimeStamp Then
+                myRTPData.PredictedTimeStamp = myRTPData.PredictedTimeStamp.AddDays(1)
+            End If
             myRTPData.PredictedPrice = PredictedPrice
         Catch ex As InvalidCastException
         Catch ex As OverflowException
