@@ -26,7 +26,7 @@ Partial Class SellaTorMobile
         Me.menuitemMinimize = New System.Windows.Forms.MenuItem()
         Me.lblAlert = New System.Windows.Forms.Label()
         Me.numAlert = New System.Windows.Forms.NumericUpDown()
-        Me.tmrRefersh = New System.Windows.Forms.Timer()
+        Me.tmrRefresh = New System.Windows.Forms.Timer()
         Me.lblCurrent = New System.Windows.Forms.Label()
         Me.lblPrice = New System.Windows.Forms.Label()
         Me.lblFuture = New System.Windows.Forms.Label()
@@ -68,10 +68,10 @@ Partial Class SellaTorMobile
         Me.numAlert.TabIndex = 3
         Me.numAlert.Value = New Decimal(New Integer() {14, 0, 0, 0})
         '
-        'tmrRefersh
+        'tmrRefresh
         '
-        Me.tmrRefersh.Enabled = True
-        Me.tmrRefersh.Interval = 60000
+        Me.tmrRefresh.Enabled = True
+        Me.tmrRefresh.Interval = 60000
         '
         'lblCurrent
         '
@@ -164,7 +164,7 @@ Partial Class SellaTorMobile
 
     Friend WithEvents lblAlert As System.Windows.Forms.Label
     Friend WithEvents numAlert As System.Windows.Forms.NumericUpDown
-    Friend WithEvents tmrRefersh As System.Windows.Forms.Timer
+    Friend WithEvents tmrRefresh As System.Windows.Forms.Timer
     Friend WithEvents lblCurrent As System.Windows.Forms.Label
     Friend WithEvents lblPrice As System.Windows.Forms.Label
     Friend WithEvents lblFuture As System.Windows.Forms.Label

@@ -44,11 +44,11 @@ Public Class SellaTorMobile
             ' We can safely ignore the error, creating it will be handled later.
         End Try
         ' Shows prices at once instead of after the first 60-second interval.
-        tmrRefersh_Tick(Nothing, Nothing)
+        tmrRefresh_Tick(Nothing, Nothing)
     End Sub
 
-    Private Sub tmrRefersh_Tick(ByVal sender As Object, ByVal e As System.EventArgs) _
-        Handles tmrRefersh.Tick
+    Private Sub tmrRefresh_Tick(ByVal sender As Object, ByVal e As System.EventArgs) _
+        Handles tmrRefresh.Tick
 
         myRTP = GetRTP()
         lblCurrent.Text = myRTP.TimeStamp & " is:"

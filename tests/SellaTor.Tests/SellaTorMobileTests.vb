@@ -29,11 +29,11 @@ Public Class SellaTorMobileTests
 
             ' Prices below zero and just under 8 stay within the colour range.
             myReply.Reply = PriceReply.Line("-1", "7.99")
-            Tick(myForm, "tmrRefersh_Tick")
+            Tick(myForm, "tmrRefresh_Tick")
             Assert.Equal(Color.FromArgb(0, 255, 0), myForm.lblPrice.ForeColor)
             Assert.Equal(Color.FromArgb(255, 255, 0), myForm.lblPrediction.ForeColor)
             myReply.Reply = PriceReply.Line("7.99", "-1")
-            Tick(myForm, "tmrRefersh_Tick")
+            Tick(myForm, "tmrRefresh_Tick")
             Assert.Equal(Color.FromArgb(255, 255, 0), myForm.lblPrice.ForeColor)
             Assert.Equal(Color.FromArgb(0, 255, 0), myForm.lblPrediction.ForeColor)
         End Using
@@ -45,7 +45,7 @@ Public Class SellaTorMobileTests
             myForm.Show()
             Assert.False(myForm.notifyExtremePrice.Visible)
             myForm.numAlert.Value = 8
-            Tick(myForm, "tmrRefersh_Tick")
+            Tick(myForm, "tmrRefresh_Tick")
             Assert.True(myForm.notifyExtremePrice.Visible)
             Assert.Equal("High Electricity Price Alert", myForm.notifyExtremePrice.Caption)
             Assert.Contains("9.25", myForm.notifyExtremePrice.Text)
@@ -55,7 +55,7 @@ Public Class SellaTorMobileTests
             Assert.Equal("3.5", myForm.lblPrediction.Text)
 
             myReply.Reply = PriceReply.Line("3.5", "3.5")
-            Tick(myForm, "tmrRefersh_Tick")
+            Tick(myForm, "tmrRefresh_Tick")
             Tick(myForm, "tmrExtremePrice_Tick")
             Assert.False(myForm.notifyExtremePrice.Visible)
             Assert.False(myForm.tmrExtremePrice.Enabled)
@@ -63,7 +63,7 @@ Public Class SellaTorMobileTests
         Using myReply As New PriceReply(PriceReply.Line("3.5", "9.25")), myForm As New SellaTor.SellaTorMobile
             myForm.Show()
             myForm.numAlert.Value = 8
-            Tick(myForm, "tmrRefersh_Tick")
+            Tick(myForm, "tmrRefresh_Tick")
             Assert.Equal("High Electricity Forecast Price Alert", myForm.notifyExtremePrice.Caption)
             Assert.Contains("9.25", myForm.notifyExtremePrice.Text)
         End Using
@@ -98,7 +98,7 @@ Public Class SellaTorMobileTests
             Dim myForm As New SellaTor.SellaTorMobile
             myForm.Show()
             myForm.numAlert.Value = 8
-            Tick(myForm, "tmrRefersh_Tick")
+            Tick(myForm, "tmrRefresh_Tick")
             myForm.menuitemExit.PerformClick()
             Assert.False(myForm.notifyExtremePrice.Visible)
             Assert.True(myForm.IsDisposed)
