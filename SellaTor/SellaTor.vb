@@ -16,7 +16,6 @@ Public Module SellaTor
         Dim myHTTPStream As IO.Stream = Nothing
         Dim myStreamReader As IO.StreamReader = Nothing
         Dim URL As String
-        Dim response As String
         ' The c0-id is four random digits, an underscore and the first 13 digits of the current
         ' ticks, so each request URL differs.
         URL = RTPUrl & _
@@ -31,8 +30,6 @@ Public Module SellaTor
 
             ' Get the response stream.
             myHTTPStream = myWebRequest.GetResponse.GetResponseStream
-
-            response = ""
 
             myStreamReader = New IO.StreamReader(myHTTPStream)
             ' Parse the first line of the response.
