@@ -56,33 +56,33 @@ Public Class SellaTorMobile
         lblFuture.Text = myRTP.PredictedTimeStamp & " is:"
         lblPrediction.Text = myRTP.PredictedPrice
 
-        Dim Hex As Integer
+        Dim intForeColor As Integer
         ' Scales price to a 0-255 colour channel, e.g. 4 gives 128, so the text is (128,255,0). At
         ' 8 the product reaches 256, past the channel range, which is why exactly 8 gets plain
         ' yellow below. Rounding down keeps a price just under 8 at 255; a negative price gives 0.
-        Hex = Int(myRTP.Price * 32)
-        If Hex < 0 Then Hex = 0
+        intForeColor = Int(myRTP.Price * 32)
+        If intForeColor < 0 Then intForeColor = 0
         If myRTP.Price > 8 Then
-            If Hex > 255 Then
+            If intForeColor > 255 Then
                 lblPrice.ForeColor = Color.FromArgb(255, 0, 0)
             Else
-                lblPrice.ForeColor = Color.FromArgb(255, 255 - Hex, 0)
+                lblPrice.ForeColor = Color.FromArgb(255, 255 - intForeColor, 0)
             End If
         ElseIf myRTP.Price < 8 Then
-            lblPrice.ForeColor = Color.FromArgb(Hex, 255, 0)
+            lblPrice.ForeColor = Color.FromArgb(intForeColor, 255, 0)
         Else
             lblPrice.ForeColor = Color.FromArgb(255, 255, 0)
         End If
-        Hex = Int(myRTP.PredictedPrice * 32)
-        If Hex < 0 Then Hex = 0
+        intForeColor = Int(myRTP.PredictedPrice * 32)
+        If intForeColor < 0 Then intForeColor = 0
         If myRTP.PredictedPrice > 8 Then
-            If Hex > 255 Then
+            If intForeColor > 255 Then
                 lblPrediction.ForeColor = Color.FromArgb(255, 0, 0)
             Else
-                lblPrediction.ForeColor = Color.FromArgb(255, 255 - Hex, 0)
+                lblPrediction.ForeColor = Color.FromArgb(255, 255 - intForeColor, 0)
             End If
         ElseIf myRTP.PredictedPrice < 8 Then
-            lblPrediction.ForeColor = Color.FromArgb(Hex, 255, 0)
+            lblPrediction.ForeColor = Color.FromArgb(intForeColor, 255, 0)
         Else
             lblPrediction.ForeColor = Color.FromArgb(255, 255, 0)
         End If
